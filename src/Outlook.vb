@@ -160,7 +160,7 @@ Public Class Outlook
                 Try
                     ' Shell waits for regedit to exit. Its exit code is not read, so the file
                     ' existing afterwards is the only success check.
-                    Shell("regedit.exe /E " + """" + RegDatei + """" + """" + ExpRegKey + """", AppWinStyle.NormalNoFocus, True)
+                    Shell("regedit.exe /E " + """" + RegDatei + """" + " " + """" + ExpRegKey + """", AppWinStyle.NormalNoFocus, True)
                 Catch ex As Exception
                     MsgBox(ex.Message)
                 End Try
@@ -226,10 +226,10 @@ Public Class Outlook
                 Exit Sub
             End If
             If CBoutlookrestore.Checked = True Then
-                If System.IO.File.Exists(ExpVerzeichis + "\Outlook.pst") Then
+                If System.IO.File.Exists(ExpVerzeichis + "\outlook.pst") Then
                     Try
                         ' Overwrite is True here, so the live file at OutlookPST is replaced.
-                        System.IO.File.Copy(ExpVerzeichis + "\Outlook.pst", OutlookPST, True)
+                        System.IO.File.Copy(ExpVerzeichis + "\outlook.pst", OutlookPST, True)
                         If System.IO.File.Exists(OutlookPST) = False Then
                             MsgBox("Outlook.pst konnte nicht kopiert werden!", MsgBoxStyle.Critical)
                         End If
@@ -695,10 +695,10 @@ Public Class Outlook
             CBkontenrestore.Enabled = True
         End If
 
-        If System.IO.File.Exists(ExpVerzeichis + "\" + "Outlook.pst") Then
+        If System.IO.File.Exists(ExpVerzeichis + "\" + "outlook.pst") Then
             CBoutlookrestore.Enabled = True
             ' On load this text is overwritten by OrdnerAuswerten right after.
-            TBoutlookPST.Text = ExpVerzeichis + "\" + "Outlook.pst"
+            TBoutlookPST.Text = ExpVerzeichis + "\" + "outlook.pst"
         End If
 
         If System.IO.File.Exists(ExpVerzeichis + "\" + "archive.pst") Then

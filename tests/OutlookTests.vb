@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>
 ''' Tests des Hauptformulars, so wie das Programm es erzeugt, mit Profil und Sicherungen aus Umgebung.
 ''' </summary>
@@ -16,9 +14,8 @@ Public Class OutlookTests
 
     <Fact>
     Public Sub Start_ZeigtVersionDateienUndKonten()
+        ProfilAnlegen()
         DateiAnlegen(StdOutlookPST, 3 * 1048576)
-        DateiAnlegen(StdArchivePST, 1000)
-        KontenAnlegen()
         Dim Fenster = Oeffnen()
 
         Dim Version = GetType(Outlook_Tool.Outlook).Assembly.GetName().Version
@@ -38,7 +35,7 @@ Public Class OutlookTests
 
     <Fact>
     Public Sub Start_OhneProfil_NurVorhandeneSicherungenWiederherstellbar()
-        DateiAnlegen(Path.Combine(ProgrammOrdner, "Outlook.pst"), 10)
+        DateiAnlegen(Path.Combine(ProgrammOrdner, "outlook.pst"), 10)
         File.WriteAllText(Path.Combine(ProgrammOrdner, "E-Mail-Konten.reg"), "")
         Dim Fenster = Oeffnen()
 
@@ -88,7 +85,7 @@ Public Class OutlookTests
 
     <Fact>
     Public Sub Dateiwahl_WiederherstellenInEingegebenenOrdner()
-        DateiAnlegen(Path.Combine(ProgrammOrdner, "Outlook.pst"), 10)
+        DateiAnlegen(Path.Combine(ProgrammOrdner, "outlook.pst"), 10)
         Dim Ziel = Path.Combine(ProgrammOrdner, "Ziel")
         Directory.CreateDirectory(Ziel)
         Directory.CreateDirectory(OutlookOrdner)
@@ -111,8 +108,83 @@ Public Class OutlookTests
         Dim Fenster = Oeffnen()
         Dim Copyright = Element(Of Label)(Fenster, "LBCopyright")
         'Mono findet hier kein Programm, das die Adresse öffnet; der Klick darf trotzdem nicht scheitern
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Copyright, {EventArgs.Empty})
+        KlickAusloesen(Copyright)
         Assert.Equal("(c) 2009 by Renvenor - http://vb.renvenor.example", Copyright.Text)
         Assert.True(Fenster.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub Sichern_KopiertDateienUndKonten()
+        ProfilAnlegen()
+        Dim Fenster = Oeffnen()
+
+        Assert.Equal({"Exportieren erfolgreich beendet!"}, Meldungen(Sub() Klicken(Fenster, "BTNexportieren")))
+        Assert.Equal(File.ReadAllBytes(StdOutlookPST), File.ReadAllBytes(Path.Combine(ProgrammOrdner, "outlook.pst")))
+        Assert.Equal(File.ReadAllBytes(StdArchivePST), File.ReadAllBytes(Path.Combine(ProgrammOrdner, "archive.pst")))
+        Assert.Contains("""Account Name""=""post@example.org""", File.ReadAllText(Path.Combine(ProgrammOrdner, "E-Mail-Konten.reg")))
+        Assert.True(Element(Of CheckBox)(Fenster, "CBoutlookrestore").Enabled)
+        Assert.True(Element(Of CheckBox)(Fenster, "CBarchiverestore").Enabled)
+        Assert.True(Element(Of CheckBox)(Fenster, "CBkontenrestore").Enabled)
+        Assert.True(Element(Of Button)(Fenster, "BTNimportieren").Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub Sichern_OhneKontenKeineRegDatei()
+        KontenAnlegen()
+        Dim Fenster = Oeffnen()
+        Registry.CurrentUser.DeleteSubKeyTree(KontenKey)
+
+        Assert.Equal({"Es wurden keine E-Mail Konten exportiert!"}, Meldungen(Sub() Klicken(Fenster, "BTNexportieren")))
+        Assert.False(File.Exists(Path.Combine(ProgrammOrdner, "E-Mail-Konten.reg")))
+    End Sub
+
+    <Fact>
+    Public Sub Sichern_AbbruchBehaeltErsteKopie()
+        ProfilAnlegen()
+        Dim Fenster = Oeffnen()
+        'Die fehlende Archivdatei meldet einen Fehler; währenddessen kommt der Abbruch
+        File.Delete(StdArchivePST)
+
+        Dim Texte = Meldungen(Sub() Klicken(Fenster, "BTNexportieren"), Sub() KlickAusloesen(Element(Of Button)(Fenster, "BTNabbrechen")))
+        Assert.Equal(2, Texte.Count)
+        Assert.Equal("Abbruch durch Benutzer", Texte.Last())
+        Assert.True(File.Exists(Path.Combine(ProgrammOrdner, "outlook.pst")))
+        Assert.False(File.Exists(Path.Combine(ProgrammOrdner, "E-Mail-Konten.reg")))
+    End Sub
+
+    <Fact>
+    Public Sub Wiederherstellen_BringtKontenUndDateienZurueck()
+        ProfilAnlegen()
+        Dim Fenster = Oeffnen()
+        Meldungen(Sub() Klicken(Fenster, "BTNexportieren"))
+        Registry.CurrentUser.DeleteSubKeyTree(KontenKey)
+        DateiAnlegen(StdOutlookPST, 10, 1)
+        File.Delete(StdArchivePST)
+
+        Element(Of CheckBox)(Fenster, "CBkontenrestore").Checked = True
+        Element(Of CheckBox)(Fenster, "CBoutlookrestore").Checked = True
+        Element(Of CheckBox)(Fenster, "CBarchiverestore").Checked = True
+        Assert.Equal({"Wiederherstellen erfolgreich beendet!"}, Meldungen(Sub() Klicken(Fenster, "BTNimportieren")))
+        Assert.Equal(Enumerable.Repeat(CByte(7), 100), File.ReadAllBytes(StdOutlookPST))
+        Assert.Equal(Enumerable.Repeat(CByte(8), 50), File.ReadAllBytes(StdArchivePST))
+        Using Key = Registry.CurrentUser.OpenSubKey(KontenKey)
+            Assert.Equal(3, Key.GetValue("NextAccountID"))
+            Assert.Equal(RegistryValueKind.DWord, Key.GetValueKind("NextAccountID"))
+            Assert.Equal("post@example.org", Key.OpenSubKey("00000002").GetValue("Account Name"))
+            Assert.Equal(New Byte() {&HED, &H96, &H0, &H4A}, Key.OpenSubKey("00000002").GetValue("Clsid"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Wiederherstellen_OhneAuswahlUndOhneKonten()
+        ProfilAnlegen()
+        Dim Fenster = Oeffnen()
+        Meldungen(Sub() Klicken(Fenster, "BTNexportieren"))
+
+        Assert.Equal({"Bitte wählen Sie zu erst was Sie wiederherstellen möchten!"}, Meldungen(Sub() Klicken(Fenster, "BTNimportieren")))
+        'Nur die PST-Datei, der Konten-Schlüssel fehlt
+        Registry.CurrentUser.DeleteSubKeyTree(KontenKey)
+        Element(Of CheckBox)(Fenster, "CBoutlookrestore").Checked = True
+        Assert.Equal({"Wiederherstellen nicht erfolgreich beendet!"}, Meldungen(Sub() Klicken(Fenster, "BTNimportieren")))
     End Sub
 End Class

@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Reflection
-Imports Microsoft.Win32
-
 ''' <summary>
 ''' Hilfen der Tests: ein Profil (PST-Dateien, Konten-Schlüssel) anlegen und wieder entfernen,
 ''' das Hauptformular so öffnen wie das Programm es erzeugt, und Meldungen (MsgBox) beantworten.
@@ -18,15 +14,24 @@ Module Umgebung
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             f.Dispose()
         Next
-        For Each Datei In {StdOutlookPST, StdArchivePST, "Outlook.pst", "outlook.pst", "archive.pst", "E-Mail-Konten.reg"}
+        For Each Datei In {"outlook.pst", "archive.pst", "E-Mail-Konten.reg"}
             File.Delete(Path.Combine(ProgrammOrdner, Datei))
         Next
+        File.Delete(StdOutlookPST)
+        File.Delete(StdArchivePST)
         Registry.CurrentUser.DeleteSubKeyTree(KontenKey, False)
     End Sub
 
     Sub DateiAnlegen(ByVal Pfad As String, ByVal Bytes As Integer, Optional ByVal Inhalt As Byte = 1)
         Directory.CreateDirectory(Path.GetDirectoryName(Pfad))
         File.WriteAllBytes(Pfad, Enumerable.Repeat(Inhalt, Bytes).ToArray())
+    End Sub
+
+    'Beide PST-Dateien im Standard Ordner und der Konten-Schlüssel
+    Sub ProfilAnlegen()
+        DateiAnlegen(StdOutlookPST, 100, 7)
+        DateiAnlegen(StdArchivePST, 50, 8)
+        KontenAnlegen()
     End Sub
 
     Sub KontenAnlegen()
@@ -50,10 +55,20 @@ Module Umgebung
         Return CType(Fenster.Controls.Find(Name, True)(0), T)
     End Function
 
+    Sub Klicken(ByVal Fenster As Form, ByVal Name As String)
+        Element(Of Button)(Fenster, Name).PerformClick()
+    End Sub
+
+    'Löst das Click-Ereignis aus, auch wo PerformClick es nicht kann (Label, gesperrtes Formular)
+    Sub KlickAusloesen(ByVal Element As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Element, {EventArgs.Empty})
+    End Sub
+
     ''' <summary>
-    ''' Führt Aktion aus, schließt jede Meldung, die dabei erscheint, mit Antwort und gibt ihre Texte zurück.
+    ''' Führt Aktion aus, schließt jede Meldung, die dabei erscheint, und gibt ihre Texte zurück.
+    ''' Bei wird aufgerufen, während eine Meldung offen ist.
     ''' </summary>
-    Function Meldungen(ByVal Aktion As Action, Optional ByVal Antwort As DialogResult = DialogResult.OK) As List(Of String)
+    Function Meldungen(ByVal Aktion As Action, Optional ByVal Bei As Action = Nothing) As List(Of String)
         Dim Texte As New List(Of String)
         Dim Gesehen As New HashSet(Of Form)
         Using Uhr As New Timer With {.Interval = 50}
@@ -62,7 +77,8 @@ Module Umgebung
                     For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                         If f.GetType().Name = "MessageBoxForm" AndAlso Gesehen.Add(f) Then
                             Texte.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                            f.DialogResult = Antwort
+                            If Bei IsNot Nothing Then Bei()
+                            f.DialogResult = DialogResult.OK
                         End If
                     Next
                 End Sub
