@@ -15,8 +15,8 @@ Public Class Outlook
     Dim ExpRegKey As String = "HKEY_CURRENT_USER\Software\Microsoft\Windows NT\CurrentVersion\Windows Messaging Subsystem\Profiles\Outlook\9375CFF0413111d3B88A00104B2A6676"
 
     ''' <summary>
-    ''' The code strips the file name by cutting the last 12 characters, which only works if these
-    ''' paths end in "\Outlook.pst" or "\archive.pst". Example: "C:\X\Outlook.pst" becomes "C:\X".
+    ''' The code strips the file name by cutting the path at its last separator. Example:
+    ''' "C:\X\Outlook.pst" becomes "C:\X".
     ''' </summary>
     Dim StdOutlookPST As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) + "\Microsoft\Outlook\Outlook.pst"
     Dim StdArchivePST As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) + "\Microsoft\Outlook\archive.pst"
@@ -100,22 +100,17 @@ Public Class Outlook
 
         'Checkbox überprüfen ob die Persönliche Ordner Datei gesichert werden soll
         If CBoutlooksave.Checked = True Then
-            ' File.Copy without an overwrite flag throws if the target exists, so the old backup
-            ' is deleted first.
-            If System.IO.File.Exists(ExpVerzeichis + "\outlook.pst") Then
-                System.IO.File.Delete(My.Application.Info.DirectoryPath + "\outlook.pst")
-            End If
-            If System.IO.File.Exists(ExpVerzeichis + "\outlook.pst") = False Then
-                Try
-                    System.IO.File.Copy(OutlookPST, ExpVerzeichis + "\outlook.pst")
+            ' File.Copy overwrites the old backup only once the source file could be opened, so a
+            ' failed copy keeps it.
+            Try
+                System.IO.File.Copy(OutlookPST, ExpVerzeichis + "\outlook.pst", True)
 
-                    If System.IO.File.Exists(ExpVerzeichis + "\outlook.pst") = False Then
-                        MsgBox("Outlook.pst konnte nicht kopiert werden!", MsgBoxStyle.Critical)
-                    End If
-                Catch ex As Exception
-                    MsgBox(ex.Message, MsgBoxStyle.Critical, "outlook.pst")
-                End Try
-            End If
+                If System.IO.File.Exists(ExpVerzeichis + "\outlook.pst") = False Then
+                    MsgBox("Outlook.pst konnte nicht kopiert werden!", MsgBoxStyle.Critical)
+                End If
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical, "outlook.pst")
+            End Try
         End If
 
         ' Cancelling here keeps the PST backup already written and skips the rest.
@@ -127,20 +122,15 @@ Public Class Outlook
 
         'Checkbox überprüfen ob die Archive Ordner Datei gesichert werden soll
         If CBarchivesave.Checked = True Then
-            If System.IO.File.Exists(ExpVerzeichis + "\archive.pst") Then
-                System.IO.File.Delete(ExpVerzeichis + "\archive.pst")
-            End If
-            If System.IO.File.Exists(ExpVerzeichis + "\archive.pst") = False Then
-                Try
-                    System.IO.File.Copy(ArchivePST, ExpVerzeichis + "\archive.pst")
+            Try
+                System.IO.File.Copy(ArchivePST, ExpVerzeichis + "\archive.pst", True)
 
-                    If System.IO.File.Exists(ExpVerzeichis + "\archive.pst") = False Then
-                        MsgBox("Archive.pst konnte nicht kopiert werden!", MsgBoxStyle.Critical)
-                    End If
-                Catch ex As Exception
-                    MsgBox(ex.Message, MsgBoxStyle.Critical, "archive.pst")
-                End Try
-            End If
+                If System.IO.File.Exists(ExpVerzeichis + "\archive.pst") = False Then
+                    MsgBox("Archive.pst konnte nicht kopiert werden!", MsgBoxStyle.Critical)
+                End If
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical, "archive.pst")
+            End Try
         End If
 
         PGBcopy.Value = 66
@@ -203,6 +193,7 @@ Public Class Outlook
         LBCopyright.Visible = False
 
         PGBcopy.Value = 0
+        Abbrechen = False
         'Checkbox überprüfen ob die Konten wiederhergestellt werden sollen
         If CBkontenrestore.Checked = True Or CBoutlookrestore.Checked = True Or CBarchiverestore.Checked = True Then
             If CBkontenrestore.Checked = True Then
@@ -327,8 +318,7 @@ Public Class Outlook
                 .RootFolder = System.Environment.SpecialFolder.MyComputer
             End With
             If FolderBrowserDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                ' Always appends "\Outlook.pst", keeping the 12-character suffix that the
-                ' folder-stripping code relies on.
+                ' Always appends "\Outlook.pst" to the chosen folder.
                 OutlookPST = FolderBrowserDialog1.SelectedPath + "\Outlook.pst"
                 TBoutlookPST.Text = OutlookPST
             End If
@@ -507,7 +497,7 @@ Public Class Outlook
         End If
 
         'Ordnerexistenz prüfen
-        Dim Ordner As String = OutlookPST.Remove(OutlookPST.Length - 12, 12)
+        Dim Ordner As String = OutlookPST.Remove(OutlookPST.LastIndexOfAny({"\"c, "/"c}))
         If System.IO.Directory.Exists(Ordner) = False Then
             Dim Antwort As MsgBoxResult = MsgBox("Der Standard Ordner ist nicht vorhanden!" + vbCrLf + "Soll der Ordner jetzt erstellt werden?", MsgBoxStyle.YesNo Or MsgBoxStyle.Information, "Ordner nicht vorhanden")
             If Antwort = MsgBoxResult.Yes Then
@@ -538,8 +528,8 @@ Public Class Outlook
             TBarchivePST.Text = ArchivePST
         End If
 
-        ' Same 12-character rule as above: "\archive.pst" is also 12 characters long.
-        Dim Ordner As String = ArchivePST.Remove(ArchivePST.Length - 12, 12)
+        ' Same folder rule as above.
+        Dim Ordner As String = ArchivePST.Remove(ArchivePST.LastIndexOfAny({"\"c, "/"c}))
         If System.IO.Directory.Exists(Ordner) = False Then
             Dim Antwort As MsgBoxResult = MsgBox("Der Standard Ordner ist nicht vorhanden!" + vbCrLf + "Soll der Ordner jetzt erstellt werden?", MsgBoxStyle.YesNo Or MsgBoxStyle.Information, "Ordner nicht vorhanden")
             If Antwort = MsgBoxResult.Yes Then
@@ -559,20 +549,18 @@ Public Class Outlook
     Private Sub TBoutlookPST_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles TBoutlookPST.Leave
         'Abfrage überprüfen ob Live Restore
         If CBoutlookrestore.Checked = True Then
-            'Abfrage ob die Eingabe leer ist, dann auf den Standard Pfad zurückschreiben daher die Bereinigung um outlook.pst [-12]
+            'Abfrage ob die Eingabe leer ist, dann auf den Standard Pfad zurückschreiben daher die Bereinigung um outlook.pst
             'Localnamespace für Pfad Standard
-            Dim FolderPST As String = OutlookPST.Remove(OutlookPST.Length - 12, 12)
+            Dim FolderPST As String = OutlookPST.Remove(OutlookPST.LastIndexOfAny({"\"c, "/"c}))
 
             ' In restore mode the box holds a folder, so it is compared with the folder part of
             ' OutlookPST. Input that is not an existing folder is reverted.
             If TBoutlookPST.Text <> FolderPST Then
                 Try
                     If System.IO.Directory.Exists(TBoutlookPST.Text) Then
-                        ' The file name typed here must keep its 12-character length for the later
-                        ' Remove calls.
                         OutlookPST = TBoutlookPST.Text + "\" + "Outlook.pst"
                     Else
-                        TBoutlookPST.Text = OutlookPST
+                        TBoutlookPST.Text = FolderPST
                     End If
                 Catch
 
@@ -604,16 +592,16 @@ Public Class Outlook
     Private Sub TBarchivePST_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles TBarchivePST.Leave
         'Abfrage überprüfen ob Live Restore
         If CBarchiverestore.Checked = True Then
-            'Abfrage ob die Eingabe leer ist, dann auf den Standard Pfad zurückschreiben deshalb die Bereinigung um archive.pst [-12]
+            'Abfrage ob die Eingabe leer ist, dann auf den Standard Pfad zurückschreiben deshalb die Bereinigung um archive.pst
             'Localnamespace für Pfad Standard
-            Dim FolderPST As String = ArchivePST.Remove(ArchivePST.Length - 12, 12)
+            Dim FolderPST As String = ArchivePST.Remove(ArchivePST.LastIndexOfAny({"\"c, "/"c}))
 
             If TBarchivePST.Text <> FolderPST Then
                 Try
                     If System.IO.Directory.Exists(TBarchivePST.Text) Then
                         ArchivePST = TBarchivePST.Text + "\" + "Archive.pst"
                     Else
-                        TBarchivePST.Text = ArchivePST
+                        TBarchivePST.Text = FolderPST
                     End If
                 Catch
                     MsgBox("Die Eingabe: " + TBarchivePST.Text + " ist ungültig!", MsgBoxStyle.Critical, "Fehler")
@@ -803,8 +791,8 @@ Public Class Outlook
     Sub RestoreOrdnerAuswerten()
         'Ordner suchen
         'Erster Schritt-> Pfad der PST's ohne Dateiname outlook.pst Craete Folder archive.pst
-        Dim OutlookPSTFolder As String = OutlookPST.Remove(OutlookPST.Length - 12, 12)
-        Dim ArchivePSTFolder As String = ArchivePST.Remove(ArchivePST.Length - 12, 12)
+        Dim OutlookPSTFolder As String = OutlookPST.Remove(OutlookPST.LastIndexOfAny({"\"c, "/"c}))
+        Dim ArchivePSTFolder As String = ArchivePST.Remove(ArchivePST.LastIndexOfAny({"\"c, "/"c}))
 
         'Zweiter Schritt: Prüfen ob der Ordner existiert
         'Wenn CB Outlook Restore Checked = true

@@ -126,6 +126,12 @@ Public Class OutlookTests
         Assert.True(Element(Of CheckBox)(Fenster, "CBarchiverestore").Enabled)
         Assert.True(Element(Of CheckBox)(Fenster, "CBkontenrestore").Enabled)
         Assert.True(Element(Of Button)(Fenster, "BTNimportieren").Enabled)
+        'Hält Outlook die Datei offen, scheitert die Kopie, und die letzte Sicherung bleibt
+        Element(Of CheckBox)(Fenster, "CBoutlooksave").Checked = True
+        Using Offen As New FileStream(StdOutlookPST, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            Assert.Equal(2, Meldungen(Sub() Klicken(Fenster, "BTNexportieren")).Count)
+        End Using
+        Assert.Equal(File.ReadAllBytes(StdOutlookPST), File.ReadAllBytes(Path.Combine(ProgrammOrdner, "outlook.pst")))
     End Sub
 
     <Fact>
@@ -157,6 +163,8 @@ Public Class OutlookTests
         ProfilAnlegen()
         Dim Fenster = Oeffnen()
         Meldungen(Sub() Klicken(Fenster, "BTNexportieren"))
+        'Ein Abbruch, der erst nach dem Sichern ankommt, gilt nicht für das Wiederherstellen
+        KlickAusloesen(Element(Of Button)(Fenster, "BTNabbrechen"))
         Registry.CurrentUser.DeleteSubKeyTree(KontenKey)
         DateiAnlegen(StdOutlookPST, 10, 1)
         File.Delete(StdArchivePST)
