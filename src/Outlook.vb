@@ -338,8 +338,8 @@ Public Class Outlook
             End With
             'Datei auswählen/prüfen/übernehmen
             If Dialog.ShowDialog = Windows.Forms.DialogResult.OK Then
-                If Dialog.FileName.ToString.Contains(".pst") = True Then
-                    OutlookPST = Dialog.FileName.ToString
+                If Dialog.FileName.Contains(".pst") = True Then
+                    OutlookPST = Dialog.FileName
                     TBoutlookPST.Text = OutlookPST
                     TBoutlookPST.Enabled = True
 
@@ -383,8 +383,8 @@ Public Class Outlook
             End With
             'Datei auswählen/prüfen/übernehmen
             If Dialog.ShowDialog = Windows.Forms.DialogResult.OK Then
-                If Dialog.FileName.ToString.Contains(".pst") = True Then
-                    ArchivePST = Dialog.FileName.ToString
+                If Dialog.FileName.Contains(".pst") = True Then
+                    ArchivePST = Dialog.FileName
                     TBarchivePST.Text = ArchivePST
                     TBarchivePST.Enabled = True
 
