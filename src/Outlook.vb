@@ -765,19 +765,17 @@ Public Class Outlook
         'Beim öffnen des Key wird eine Exception ausgelöst, wenn kein Eintrag vorhanden ist
         'Value: NextAccountID
 
-        Dim KeyValue As String
         Try
             ' Must stay the same path as ExpRegKey under HKEY_CURRENT_USER, or the check and the
             ' export would look at different keys.
             Dim AccountColl As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows NT\CurrentVersion\Windows Messaging Subsystem\Profiles\Outlook\9375CFF0413111d3B88A00104B2A6676")
             ' OpenSubKey returns Nothing for a missing key, so this line throws and the catch
             ' handles the "no accounts" case.
-            KeyValue = CStr(AccountColl.GetValue("NextAccountID"))
+            AccountColl.GetValue("NextAccountID")
             CBkontensave.Enabled = True
             CBkontensave.Checked = True
             AccountColl.Close()
         Catch
-            KeyValue = "NoInstall"
             CBkontensave.Enabled = False
             CBkontensave.Checked = False
             AuswertungNachImport = False
